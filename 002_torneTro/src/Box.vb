@@ -32,8 +32,8 @@ Partial Public Class Box
     Private _caption As String = ""
     Private _bordercolor As Color
     ''' <summary>
-    ''' The colours restored on mouse leave. BorderColor updates _origBorderColor, but FillColor
-    ''' does not update _origFillColor, which is only captured in Load.
+    ''' The colours restored on mouse leave. BorderColor updates _origBorderColor and FillColor
+    ''' updates _origFillColor; Load captures both.
     ''' </summary>
     Private _origBorderColor As Color
     Private _origFillColor As Color
@@ -108,6 +108,7 @@ Partial Public Class Box
         End Get
         Set(ByVal Value As Color)
             _fillcolor = Value
+            _origFillColor = Value
             Me.Invalidate()
         End Set
     End Property

@@ -406,10 +406,24 @@ Module GeneralFunctions
         ElseIf spath.StartsWith("http://") Then
             sNoPath = Split(spath.Trim("/"c), "/")
         Else
-            sNoPath = Split(spath, "\")
+            sNoPath = Split(spath, System.IO.Path.DirectorySeparatorChar)
         End If
         Return sNoPath(sNoPath.Length - 1)
     End Function
+
+    Public Sub OpenDocument(ByVal Target As String)
+        ' Opens a web address or a document with the desktop's program for it. Mono's
+        ' Process.Start does not reach xdg-open, so on Unix it is called directly; a missing
+        ' document throws there as Process.Start does on Windows.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            If Not Target.StartsWith("http://") And Not System.IO.File.Exists(Target) Then
+                Throw New System.IO.FileNotFoundException("Cannot find the specified file", Target)
+            End If
+            Process.Start(New ProcessStartInfo("xdg-open", """" & Target & """") With {.UseShellExecute = False})
+        Else
+            Process.Start(Target)
+        End If
+    End Sub
 
     Public Function TrimExtension(ByVal sFileName As String)
         ' PURPOSE:  Given a filename, return the filename but with the extension removed

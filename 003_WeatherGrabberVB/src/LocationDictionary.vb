@@ -46,9 +46,12 @@ Public Class LocationDictionary
            item.Index = key
        End Sub
        Public Sub Add(ByVal Item As Location)
-           ' The first location added to an empty dictionary gets key 1. If the key already
-           ' exists, Dictionary.Add throws and Index is left unchanged.
+           ' The first location added to an empty dictionary gets key 1; a key a Remove left
+           ' taken is passed over for the next free one.
            Dim key As Integer = Dictionary.Count + 1
+           Do While Dictionary.Contains(key)
+               key += 1
+           Loop
            Dictionary.Add(key, Item)
            Item.Index = key
        End Sub
@@ -59,7 +62,7 @@ Public Class LocationDictionary
 
 	Public Sub Remove(ByVal Location As Location)
 		Dim i As Integer
-           For i = 0 To Dictionary.Count
+           For Each i In New ArrayList(Dictionary.Keys)
                If Dictionary.Item(i) Is Location Then Remove(i)
 		Next
 	End Sub

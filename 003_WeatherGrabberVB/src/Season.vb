@@ -1,7 +1,9 @@
 Public Class Season
     Public Function GetSeason(ByVal iDate As Date) As Seasontypes
         ' The bounds are "M/D/yyyy" strings converted with the current culture. Seasons start on
-        ' fixed calendar days, so March 20 is Spring.
+        ' fixed calendar days, so March 20 is Spring. The time of day is dropped, so the last day
+        ' of a season counts in full.
+        iDate = iDate.Date
         If (iDate >= "3/20/" & iDate.Year) And (iDate <= "6/20/" & iDate.Year) Then
             Return Seasontypes.Spring
         ElseIf (iDate >= "6/21/" & iDate.Year) And (iDate <= "9/21/" & iDate.Year) Then

@@ -253,7 +253,7 @@ Partial Class main
         Me.DrabetroScroller1.ScrollEnabled = True
         Me.DrabetroScroller1.ScrollSpeed = 60
         Me.DrabetroScroller1.ScrollText = "Label1"
-        Me.DrabetroScroller1.ScrollType = lorriRen.drabetroScroller.ScrollMode.ScrollLeftToRight
+        Me.DrabetroScroller1.ScrollType = lorriRen.drabetroScroller.ScrollMode.LeftToRight
         Me.DrabetroScroller1.Size = New System.Drawing.Size(312, 16)
         Me.DrabetroScroller1.TabIndex = 23
         Me.DrabetroScroller1.Visible = False

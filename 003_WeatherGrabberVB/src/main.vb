@@ -45,7 +45,7 @@ Public Class main
         Application.Run(New main)
     End Sub
     Private Sub notifyIcon1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NotifyIcon1.DoubleClick
-        Process.Start("http://www.weather.com/weather/local/" & DefaultLocation.ZipCode)
+        OpenDocument("http://www.weather.com/weather/local/" & DefaultLocation.ZipCode)
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
@@ -185,7 +185,7 @@ Public Class main
 
             Me.DrabetroScroller1.ScrollText = Location.Weather.WarningText.ToUpper
 
-            Me.DrabetroScroller1.ScrollType = lorriRen.drabetroScroller.ScrollMode.ScrollRightToLeft
+            Me.DrabetroScroller1.ScrollType = lorriRen.drabetroScroller.ScrollMode.RightToLeft
             Me.DrabetroScroller1.ScrollSpeed = 30
 
             Select Case Location.Weather.WarningColor.ToString
@@ -193,22 +193,22 @@ Public Class main
                 Case "Color [Gold]"
                     Me.DrabetroScroller1.ForeColor = System.Drawing.Color.Black
                     Me.DrabetroScroller1.BackColor = System.Drawing.Color.Gold
-                    Location.Weather.WarningImage = Application.StartupPath & "\!yellow.ico"
+                    Location.Weather.WarningImage = Path.Combine(Application.StartupPath, "!yellow.ico")
 
                 Case "Color [Red]"
                     Me.DrabetroScroller1.ForeColor = System.Drawing.Color.White
                     Me.DrabetroScroller1.BackColor = System.Drawing.Color.Red
-                    Location.Weather.WarningImage = Application.StartupPath & "\!red.ico"
+                    Location.Weather.WarningImage = Path.Combine(Application.StartupPath, "!red.ico")
 
                 Case "Color [Orange]"
                     Me.DrabetroScroller1.ForeColor = System.Drawing.Color.White
                     Me.DrabetroScroller1.BackColor = System.Drawing.Color.Orange
-                    Location.Weather.WarningImage = Application.StartupPath & "\!orange.ico"
+                    Location.Weather.WarningImage = Path.Combine(Application.StartupPath, "!orange.ico")
 
                 Case "Color [Green]"
                     Me.DrabetroScroller1.ForeColor = System.Drawing.Color.White
                     Me.DrabetroScroller1.BackColor = System.Drawing.Color.Green
-                    Location.Weather.WarningImage = Application.StartupPath & "\!green.ico"
+                    Location.Weather.WarningImage = Path.Combine(Application.StartupPath, "!green.ico")
 
             End Select
 
@@ -431,9 +431,19 @@ Public Class main
 
     Private Sub main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim drabetroSeasons As New Season
-
         If Registration() = False Then End
+
+        StartWeather()
+
+    End Sub
+
+    ''' <summary>
+    ''' The whole start behind the licence check: background picture, saved locations and the
+    ''' weather for the saved zip code.
+    ''' </summary>
+    Friend Sub StartWeather()
+
+        Dim drabetroSeasons As New Season
 
         Dim Picture As String
 
@@ -451,14 +461,14 @@ Public Class main
 
             Select Case drabetroSeasons.GetSeason(Now)
                 Case Seasontypes.Autumn
-                    BackgroundImage = System.Drawing.Bitmap.FromFile(Application.StartupPath & "\autumn-small.jpg")
+                    BackgroundImage = System.Drawing.Bitmap.FromFile(Path.Combine(Application.StartupPath, "autumn-small.jpg"))
                 Case Seasontypes.Spring
-                    BackgroundImage = System.Drawing.Bitmap.FromFile(Application.StartupPath & "\spring-small.jpg")
+                    BackgroundImage = System.Drawing.Bitmap.FromFile(Path.Combine(Application.StartupPath, "spring-small.jpg"))
                 Case Seasontypes.Summer
-                    BackgroundImage = System.Drawing.Bitmap.FromFile(Application.StartupPath & "\summer-small.jpg")
+                    BackgroundImage = System.Drawing.Bitmap.FromFile(Path.Combine(Application.StartupPath, "summer-small.jpg"))
 
                 Case Seasontypes.Winter
-                    BackgroundImage = System.Drawing.Bitmap.FromFile(Application.StartupPath & "\winter-small.jpg")
+                    BackgroundImage = System.Drawing.Bitmap.FromFile(Path.Combine(Application.StartupPath, "winter-small.jpg"))
 
             End Select
 
@@ -531,7 +541,7 @@ Public Class main
             End If
 
             'If the default zip cannot be found
-            DefaultLocation = Locations.Item(1)
+            DefaultLocation = Locations.Item(0)
             DefaultLocation.UpdateWeather()
             GetRegValue("ZipCode", DefaultLocation.ZipCode)
             UpdateUI(Me.DefaultLocation)
@@ -705,7 +715,7 @@ Public Class main
         Dim W As New Process
 
         Try
-            Process.Start(Application.StartupPath & "\WeatherGrabber.chm")
+            OpenDocument(Path.Combine(Application.StartupPath, "WeatherGrabber.chm"))
         Catch
             MsgBox("Could not location help file." & vbCrLf & "Please re-install WeatherGrabber", MsgBoxStyle.Critical, "Error")
         End Try
@@ -757,16 +767,16 @@ Public Class main
         Select Case sender.text
             Case "Spring"
                 UseCustomPicture = False
-                PictureBackground = System.Drawing.Bitmap.FromFile(Application.StartupPath & "\spring-small.jpg")
+                PictureBackground = System.Drawing.Bitmap.FromFile(Path.Combine(Application.StartupPath, "spring-small.jpg"))
             Case "Summer"
                 UseCustomPicture = False
-                PictureBackground = System.Drawing.Bitmap.FromFile(Application.StartupPath & "\summer-small.jpg")
+                PictureBackground = System.Drawing.Bitmap.FromFile(Path.Combine(Application.StartupPath, "summer-small.jpg"))
             Case "Autumn"
                 UseCustomPicture = False
-                PictureBackground = System.Drawing.Bitmap.FromFile(Application.StartupPath & "\autumn-small.jpg")
+                PictureBackground = System.Drawing.Bitmap.FromFile(Path.Combine(Application.StartupPath, "autumn-small.jpg"))
             Case "Winter"
                 UseCustomPicture = False
-                PictureBackground = System.Drawing.Bitmap.FromFile(Application.StartupPath & "\winter-small.jpg")
+                PictureBackground = System.Drawing.Bitmap.FromFile(Path.Combine(Application.StartupPath, "winter-small.jpg"))
             Case "Custom"
 
                 Try
@@ -779,7 +789,7 @@ Public Class main
                     If Me.PictureFileDialog.ShowDialog = DialogResult.Cancel Then
                         Exit Sub
                     End If
-                    PictureLocation = Application.StartupPath & "\" & GeneralFunctions.TrimPath(Me.PictureFileDialog.FileName())
+                    PictureLocation = Path.Combine(Application.StartupPath, GeneralFunctions.TrimPath(Me.PictureFileDialog.FileName()))
 
                     'must resize photo before use so check for valid photo type first
                     If PictureLocation.ToLower.EndsWith(".bmp") = False And _
@@ -886,6 +896,9 @@ Public Class main
                 Exit Sub
 
             End Try
+        Else
+            Me.Timer1.Enabled = True
+            Exit Sub
         End If
 
         'Verify not already exists

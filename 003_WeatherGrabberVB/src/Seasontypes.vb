@@ -1,0 +1,6 @@
+Public Enum Seasontypes
+    Spring
+    Summer
+    Autumn
+    Winter
+End Enum
