@@ -58,6 +58,10 @@ Module Harness
         Next
     End Sub
 
+    Sub SaveLocation(ByVal ZipCode As String, ByVal Name As String)
+        SetRegValue("Software\TELNEREL\WeatherGrabber\Locations\" & ZipCode & "\Name", Name)
+    End Sub
+
     Function CallPrivate(ByVal Target As Object, ByVal Name As String, ByVal ParamArray Args() As Object) As Object
         Return Target.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, Args)
     End Function

@@ -97,7 +97,7 @@ Public Class RuleTests
     <Fact>
     Public Sub RecordReportShowsGreen()
         Using m As main = NewMain()
-            SetRegValue("Software\TELNEREL\WeatherGrabber\Locations\85001\Name", "Phoenix, AZ")
+            SaveLocation("85001", "Phoenix, AZ")
             SetRegValue("Software\TELNEREL\WeatherGrabber\ZipCode", "85001")
             m.StartWeather()
             Assert.Equal("A NEW RECORD HAS BEEN SET FOR YOUR AREA!", m.DrabetroScroller1.ScrollText)
@@ -109,7 +109,7 @@ Public Class RuleTests
     <Fact>
     Public Sub StartFallsBackToTheFirstPlaceWhenTheSavedZipCodeIsGone()
         Using m As main = NewMain()
-            SetRegValue("Software\TELNEREL\WeatherGrabber\Locations\80202\Name", "Denver, CO")
+            SaveLocation("80202", "Denver, CO")
             SetRegValue("Software\TELNEREL\WeatherGrabber\ZipCode", "33101")
             m.StartWeather()
             Assert.Equal("Denver, CO", m.lblLocation.Text)

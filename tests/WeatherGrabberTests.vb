@@ -14,10 +14,6 @@ Public Class WeatherGrabberTests
         ClearRegistry()
     End Sub
 
-    Private Shared Sub SaveLocation(ByVal ZipCode As String, ByVal Name As String)
-        SetRegValue("Software\TELNEREL\WeatherGrabber\Locations\" & ZipCode & "\Name", Name)
-    End Sub
-
     Private Shared Function MenuItem(ByVal Items As Menu.MenuItemCollection, ByVal Text As String) As MenuItem
         For Each Item As MenuItem In Items
             If Item.Text = Text Then Return Item

@@ -9,6 +9,10 @@ Namespace AxSHDocVw
 
         Public Property OcxState As AxHost.State
 
+        Public Sub New()
+            UseMnemonic = False
+        End Sub
+
         Public Sub Navigate(ByVal URL As String)
             Text = URL
         End Sub
