@@ -53,7 +53,7 @@ Namespace WindowsExtendedControls
     Public Class ShapeEx
         Inherits Control
 
-        Public Property AlphaBlend As Byte
+        Public Property AlphaBlend As Byte = 255
         Public Property BackgroundTexture As Image
         Public Property BorderOptions As New BorderProperties(0, Color.Black, False, DashStyle.Solid, Border3DStyle.Flat, Color.Empty, Color.Empty, LinearGradientMode.Horizontal)
         Public Property FillColor As Color = SystemColors.Control
