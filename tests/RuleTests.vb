@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Net
-Imports Microsoft.Win32
 Imports Xunit
 Imports WeatherGrabber.VB
 

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Microsoft.Win32
 Imports Xunit
 Imports WeatherGrabber.VB
 
