@@ -199,6 +199,7 @@ Public Class WeatherGrabberTests
             MenuItem(LocationsMenu(m).MenuItems, "Denver, CO").PerformClick()
             m.Show()
             MenuItem(m.ContextMenu1.MenuItems, "Exit").PerformClick()
+            Assert.False(m.NotifyIcon1.Visible)
             Assert.Equal("80202", GetValue("Software\TELNEREL\WeatherGrabber\ZipCode", ""))
         End Using
     End Sub

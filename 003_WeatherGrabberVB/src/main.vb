@@ -601,7 +601,7 @@ Public Class main
         With Item
             .Text = "Exit"
             .Enabled = True
-            AddHandler .Click, AddressOf mnuExit_Click
+            AddHandler .Click, AddressOf ExitSelect
         End With
         ContextMenu1.MenuItems.Add(Item)
 
