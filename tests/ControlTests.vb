@@ -46,6 +46,11 @@ Public Class ScrollerTests
         Assert.Equal(-1, Label.Left)
         CallPrivate(Scroller, "tmrScroll_Tick", Nothing, EventArgs.Empty)
         Assert.Equal(0, Label.Left)
+
+        ' Longer text pushes the right edge past Width while moving right: it turns back.
+        Label.Left = Scroller.Width - Label.Width + 5
+        CallPrivate(Scroller, "tmrScroll_Tick", Nothing, EventArgs.Empty)
+        Assert.Equal(Scroller.Width + 4, Label.Right)
     End Sub
 End Class
 

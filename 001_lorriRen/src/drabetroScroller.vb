@@ -78,8 +78,9 @@ Public Class drabetroScroller
         If ScrollType = ScrollMode.Toggle Then
             If sMode = ScrollMode.LeftToRight Then
                 ' fWidth is the right edge before moving; with Width 392 and a 100-pixel label,
-                ' direction flips at Left 292.
-                If fWidth = Width Then
+                ' direction flips at Left 292, or at once when longer text or a narrower control
+                ' has pushed the edge past Width.
+                If fWidth >= Width Then
                     sMode = ScrollMode.RightToLeft
                 Else
                     lblScroll.Left += 1
