@@ -95,6 +95,17 @@ Public Class BoxTests
             Picture = Render(Box)
             Assert.Equal(Color.Honeydew.ToArgb, Picture.GetPixel(Box.Width \ 2, Box.Height \ 2).ToArgb)
             Assert.Equal(Color.Navy.ToArgb, Picture.GetPixel(0, 0).ToArgb)
+
+            ' In a panel of another colour, a caption set again on a round box shows over a strip
+            ' in the panel's colour.
+            Dim Holder As New Panel With {.BackColor = Color.LightBlue, .Size = Box.Size}
+            Owner.Controls.Add(Holder)
+            Holder.Controls.Add(Box)
+            Box.Caption = "Later"
+            Box.BorderType = Box.BorderTypes.Round
+            Picture = Render(Box)
+            Assert.True(Box.lblCaption.Visible)
+            Assert.Equal(Color.LightBlue.ToArgb, Picture.GetPixel(Box.Width \ 2, 1).ToArgb)
         End Using
     End Sub
 

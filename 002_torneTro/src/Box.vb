@@ -226,6 +226,9 @@ Partial Public Class Box
         Dim wid As Int32
         Dim bg As Color 'Back color for label
 
+        ' DrawSquare hides the label while there is no caption; any border shows it again.
+        lblCaption.Visible = True
+
         ' With Round, curve 8 and label width 52, the label sits at Left 10 and the strip is 55
         ' wide. With Square, Left is 6 and the width is 49.
         If _bordertype = BorderTypes.Round Then
@@ -238,8 +241,8 @@ Partial Public Class Box
         End If
 
         If BackgroundImage Is Nothing Then
-            ' Reads ParentForm, so the box must sit on a form whenever a caption is set.
-            bg = ParentForm.BackColor
+            ' The colour of whatever holds the box, a form or a panel.
+            bg = Parent.BackColor
         Else
             bg = Color.Transparent
         End If
@@ -253,6 +256,7 @@ Partial Public Class Box
 
         g.FillRectangle(myBrush, r)
         g.FillRectangle(myBrush, r2)
+        myBrush.Dispose()
 
     End Sub
 
@@ -302,8 +306,10 @@ Partial Public Class Box
         If BorderWidth > 0 Then
             ' One pixel less than the fill height keeps the bottom border line inside the client
             ' area.
-            g.DrawRoundRectangle(e.Graphics, New Pen(_bordercolor, _borderwidth), 0, cval, Me.Width - 1, Me.Height - cval - 1, _
-            _curveaspect, _curveaspect)
+            Using BorderPen As New Pen(_bordercolor, _borderwidth)
+                g.DrawRoundRectangle(e.Graphics, BorderPen, 0, cval, Me.Width - 1, Me.Height - cval - 1, _
+                _curveaspect, _curveaspect)
+            End Using
         End If
     End Sub
 
@@ -320,15 +326,21 @@ Partial Public Class Box
                 Dim lgb As New LinearGradientBrush(b, _startcolor, _endcolor, _fillstyle)
 
                 e.Graphics.FillRectangle(lgb, b)
+                lgb.Dispose()
             Else
                 Dim sb As New SolidBrush(_fillcolor)
                 e.Graphics.FillRectangle(sb, b)
+                sb.Dispose()
             End If
             'Draw border
-            If BorderWidth > 0 Then e.Graphics.DrawRectangle(New Pen(_bordercolor, _borderwidth), mask)
+            If BorderWidth > 0 Then
+                Using BorderPen As New Pen(_bordercolor, _borderwidth)
+                    e.Graphics.DrawRectangle(BorderPen, mask)
+                End Using
+            End If
         Else
-            ' DrawSquare hides the label when there is no caption. DrawRound never changes its
-            ' visibility.
+            ' DrawSquare hides the label when there is no caption. DrawTextBox shows it again
+            ' once a caption is set.
             lblCaption.Text = ""
             lblCaption.Visible = False
             Dim b As RectangleF = New RectangleF(0, 0, Me.Width - 1, Me.Height - 1)
@@ -337,14 +349,20 @@ Partial Public Class Box
                 Dim lgb As New LinearGradientBrush(b, _startcolor, _endcolor, _fillstyle)
                 'Fill With Gradient
                 e.Graphics.FillRectangle(lgb, b)
+                lgb.Dispose()
             Else
                 Dim sb As New SolidBrush(_fillcolor)
 
                 'Fill With Color
                 e.Graphics.FillRectangle(sb, b)
+                sb.Dispose()
             End If
             'Draw border
-            If BorderWidth > 0 Then e.Graphics.DrawRectangle(New Pen(_bordercolor, _borderwidth), mask)
+            If BorderWidth > 0 Then
+                Using BorderPen As New Pen(_bordercolor, _borderwidth)
+                    e.Graphics.DrawRectangle(BorderPen, mask)
+                End Using
+            End If
 
         End If
 
@@ -393,6 +411,10 @@ Partial Public Class Box
 
         Me.Invalidate()
 
+    End Sub
+    Private Sub lblCaption_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblCaption.MouseLeave
+        ' Leaving the caption label may leave the box too, which raises no MouseLeave of its own.
+        OnMouseLeave(e)
     End Sub
     Private Sub Box_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.MouseEnter
 

@@ -22,6 +22,7 @@ Public NotInheritable Class ExtendedGraphics
         Dim rect As Drawing.RectangleF = New Drawing.RectangleF(x, y, width, height)
         Dim path As GraphicsPath = GetRoundedRect(rect, radiusX, radiusY)
         g.FillPath(brush, path)
+        path.Dispose()
     End Sub
 
     ''' <summary>
@@ -38,6 +39,8 @@ Public NotInheritable Class ExtendedGraphics
         Dim path As GraphicsPath = GetRoundedRect(rect, radiusX, radiusY)
         Dim gradient As New LinearGradientBrush(rect, Color1, Color2, FillType)
         g.FillPath(gradient, path)
+        gradient.Dispose()
+        path.Dispose()
     End Sub
 
     ''' <summary>
@@ -59,6 +62,8 @@ Public NotInheritable Class ExtendedGraphics
         gradient.SurroundColors = New Color() {Color1}
         gradient.CenterColor = Color2
         g.FillPath(gradient, path)
+        gradient.Dispose()
+        path.Dispose()
     End Sub
 
     Public Shared Sub DrawRoundRectangle(ByVal g As Graphics, ByVal pen As Pen, ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, _
@@ -76,6 +81,7 @@ Public NotInheritable Class ExtendedGraphics
         Dim rect As Drawing.RectangleF = New Drawing.RectangleF(x, y, width, height)
         Dim path As GraphicsPath = GetRoundedRect(rect, radiusX, radiusY)
         g.DrawPath(pen, path)
+        path.Dispose()
     End Sub
 
     Public Shared Function GetRoundedRect(ByVal baseRect As RectangleF, ByVal radiusX As Single, ByVal radiusY As Single) As GraphicsPath
