@@ -26,6 +26,31 @@ Public Class RuleTests
         Assert.Equal(Seasontypes.Autumn, Seasons.GetSeason(New Date(2026, 12, 21, 12, 0, 0)))
         Assert.Equal(Seasontypes.Winter, Seasons.GetSeason(New Date(2026, 12, 22)))
         Assert.Equal(Seasontypes.Winter, Seasons.GetSeason(New Date(2027, 1, 15)))
+
+        ' A culture that writes the day first reads the same bounds.
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Assert.Equal(Seasontypes.Summer, Seasons.GetSeason(New Date(2026, 7, 1)))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MassDisablePassesOverRadioButtonsAndChildNodesKeepsEveryChild()
+        Dim Holder As New Panel
+        Dim Choice As New RadioButton, Entry As New TextBox
+        Holder.Controls.AddRange({Choice, Entry})
+        MassDisable(Holder)
+        Assert.True(Choice.Enabled)
+        Assert.False(Entry.Enabled)
+
+        ' A line for each child, with the lines of a child that has more than one child of its own.
+        Dim Root As New TreeNode("Root")
+        Root.Nodes.Add("A").Nodes.AddRange({New TreeNode("A1"), New TreeNode("A2")})
+        Root.Nodes.Add("B")
+        Assert.Equal("0:0:" & vbCrLf & "0:" & vbCrLf & vbCrLf & "0:" & vbCrLf, GetChildNodes2(Root))
     End Sub
 
     <Fact>

@@ -47,6 +47,8 @@ Module GeneralFunctions
             Return True
         Catch Ex As Exception
             Return False
+        Finally
+            objEventLog.Dispose()
         End Try
     End Function
 
@@ -54,8 +56,8 @@ Module GeneralFunctions
 
         'Create the picturebox and the bitmap
         Dim objPictureBox As New PictureBox
-        ' The Bitmap keeps sPath open until the Dispose below. So dPath must differ from sPath, or
-        ' the delete of dPath fails and is rethrown.
+        ' The Bitmap keeps sPath open until it is disposed, right after drawing, so dPath may be
+        ' sPath itself.
         Dim objBitmap As New Bitmap(sPath)
         Dim objGraphic As Graphics
 
@@ -75,6 +77,7 @@ Module GeneralFunctions
             New Rectangle(0, 0, objBitmap.Width, objBitmap.Height), GraphicsUnit.Pixel)
 
         objGraphic.Dispose()
+        objBitmap.Dispose()
 
         'Save new image
         Try
@@ -90,7 +93,6 @@ Module GeneralFunctions
         ' Any failure here or in loading sPath reaches the caller as an exception. The function
         ' itself returns Nothing.
         objBitmap2.Save(dPath, System.Drawing.Imaging.ImageFormat.Jpeg)
-        objBitmap.Dispose()
         objBitmap2.Dispose()
     End Function
 
@@ -622,7 +624,7 @@ Module GeneralFunctions
         Dim yControl As Control
         For Each yControl In xControl.Controls
             If TypeOf (yControl) Is RadioButton And Not bRadioBoxes Then
-                Exit Sub
+                Continue For
             End If
             yControl.Enabled = False
         Next yControl
@@ -783,6 +785,8 @@ Module GeneralFunctions
             For ai = 0 To cNames.Length - 1
                 If cNames(ai) = oString & ibuf.ToString Then
                     ibuf = ibuf + 1
+                    ' A lower name may stand later in the list: look through it again.
+                    ai = -1
                 End If
             Next
         Else
@@ -880,7 +884,8 @@ Module GeneralFunctions
         Dim iNode As Integer
         Dim sNewChild As String
         For iNode = 0 To e.GetNodeCount(False) - 1
-            ChildNodes = iNum.ToString & ":"
+            ChildNodes = ChildNodes & iNum.ToString & ":"
+            sNewChild = ""
             If e.Nodes(iNode).GetNodeCount(False) > 1 Then
                 sNewChild = GetChildNodes2(e.Nodes(iNode), iNode)
             End If

@@ -112,9 +112,8 @@ Module Registry_Module
                 regkey2.SetValue(KeyName, DefaultValue)
                 Return DefaultValue
             Else
-                ' With the key missing and no default, the caught exception object itself is
-                ' returned.
-                Return ex
+                ' With the key missing and no default, there is no value.
+                Return Nothing
             End If
         End Try
 
@@ -208,7 +207,7 @@ Module Registry_Module
                 regkey2.SetValue(ValueName, DefaultValue)
                 Return DefaultValue
             Else
-                Return ex
+                Return Nothing
 
             End If
         End Try
@@ -261,11 +260,11 @@ Module Registry_Module
         ' Open the old registry key.
         OldRegKey = Registry.CurrentUser.OpenSubKey(oKeyName, False)
 
-        ' Create the new (additional) registry tree.
-        NewRegKey = Registry.CurrentUser.CreateSubKey(nKeyName)
-
         ' Be sure it's really there.
         If OldRegKey Is Nothing Then Return False
+
+        ' Create the new (additional) registry tree.
+        NewRegKey = Registry.CurrentUser.CreateSubKey(nKeyName)
 
         ' First we copy all of the name/value pairs
         ' stored in the old registry key into the
@@ -323,13 +322,13 @@ Module Registry_Module
         If Strip = False Then
             Return s(i)
         ElseIf Strip = True Then
-
-            For x = 0 To s.Length
+            Dim tstr As String
+            For x = 0 To s.Length - 1
                 If x <> i Then
-                    Dim tstr As String
                     tstr &= s(x)
                 End If
             Next
+            Return tstr
         End If
     End Function
 
