@@ -66,9 +66,9 @@ Public Class drabetroScroller
         ' Tag holds the Toggle direction between ticks; an empty Tag converts to 0, so Toggle
         ' starts left to right.
         Dim sMode As ScrollMode = CInt(lblScroll.Tag)
-        Dim fWidth As Int32 = lblScroll.Left + lblScroll.Width
+        Dim RightEdge As Int32 = lblScroll.Left + lblScroll.Width
         If ScrollType = ScrollMode.RightToLeft Then
-            If fWidth <= 0 Then lblScroll.Left = Width
+            If RightEdge <= 0 Then lblScroll.Left = Width
             lblScroll.Left -= 1
         End If
         If ScrollType = ScrollMode.LeftToRight Then
@@ -77,10 +77,10 @@ Public Class drabetroScroller
         End If
         If ScrollType = ScrollMode.Toggle Then
             If sMode = ScrollMode.LeftToRight Then
-                ' fWidth is the right edge before moving; with Width 392 and a 100-pixel label,
+                ' RightEdge is the right edge before moving; with Width 392 and a 100-pixel label,
                 ' direction flips at Left 292, or at once when longer text or a narrower control
                 ' has pushed the edge past Width.
-                If fWidth >= Width Then
+                If RightEdge >= Width Then
                     sMode = ScrollMode.RightToLeft
                 Else
                     lblScroll.Left += 1
