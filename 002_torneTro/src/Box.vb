@@ -268,7 +268,7 @@ Partial Public Class Box
     ''' The fill and border are drawn first and the caption strips last, so the strips cover the top
     ''' edge. BorderTypes.None draws no box at all.
     ''' </summary>
-    Private Sub UserControl1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
+    Private Sub Box_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         If _bordertype = BorderTypes.Round Then
             DrawRound(e)
         ElseIf _bordertype = BorderTypes.Square Then
@@ -284,22 +284,21 @@ Partial Public Class Box
     Private Sub DrawRound(ByVal e As System.Windows.Forms.PaintEventArgs)
 
         'Draw Rounded Box
-        Dim g As New torneTro.RoundRect.ExtendedGraphics
         ' Drops the box top by 5 pixels when a caption is shown, so the border runs beneath the
         ' middle of the label.
-        Dim cval As Object
+        Dim BoxTop As Int32
         If _caption = "" Then
-            cval = 0
+            BoxTop = 0
         Else
-            cval = 5
+            BoxTop = 5
         End If
 
         ' A solid fill goes through the gradient overload with the same colour at both ends.
         If _gradientfill Then
-            g.FillRoundRectangle(e.Graphics, 0, cval, Me.Width - 1, Me.Height - cval, _
+            ExtendedGraphics.FillRoundRectangle(e.Graphics, 0, BoxTop, Me.Width - 1, Me.Height - BoxTop, _
             _curveaspect, _curveaspect, _startcolor, _endcolor, _fillstyle)
         Else
-            g.FillRoundRectangle(e.Graphics, 0, cval, Me.Width - 1, Me.Height - cval, _
+            ExtendedGraphics.FillRoundRectangle(e.Graphics, 0, BoxTop, Me.Width - 1, Me.Height - BoxTop, _
             _curveaspect, _curveaspect, _fillcolor, _fillcolor, _fillstyle)
         End If
 
@@ -307,7 +306,7 @@ Partial Public Class Box
             ' One pixel less than the fill height keeps the bottom border line inside the client
             ' area.
             Using BorderPen As New Pen(_bordercolor, _borderwidth)
-                g.DrawRoundRectangle(e.Graphics, BorderPen, 0, cval, Me.Width - 1, Me.Height - cval - 1, _
+                ExtendedGraphics.DrawRoundRectangle(e.Graphics, BorderPen, 0, BoxTop, Me.Width - 1, Me.Height - BoxTop - 1, _
                 _curveaspect, _curveaspect)
             End Using
         End If
@@ -371,7 +370,7 @@ Partial Public Class Box
 #End Region
 
 
-    Private Sub UserControl1_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Box_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Refresh repaints at once, because every shape is computed from the current Width and
         ' Height.
         Me.Refresh()
@@ -383,7 +382,7 @@ Partial Public Class Box
         Round = 2
     End Enum
 
-    Private Sub UserControl1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Box_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SetStyle(ControlStyles.DoubleBuffer, True)
 
         ' Colours set before Load become the ones restored when the mouse leaves.
