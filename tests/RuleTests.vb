@@ -146,7 +146,7 @@ Public Class RuleTests
             m.StartWeather()
             Dim Said As String = Nothing
             WhenShown("New Location", Sub(Ask) Answer(Ask, ""))
-            CallPrivate(m, "mnuZipAddNew_Click_1", Nothing, EventArgs.Empty)
+            CallPrivate(m, "mnuZipAddNew_Click", Nothing, EventArgs.Empty)
             Assert.True(m.Timer1.Enabled)
             Assert.Equal("Fairmont, WV", m.lblLocation.Text)
 
@@ -157,7 +157,7 @@ Public Class RuleTests
                                                                        End Sub)
                                           Answer(Ask, "00000")
                                       End Sub)
-            CallPrivate(m, "mnuZipAddNew_Click_1", Nothing, EventArgs.Empty)
+            CallPrivate(m, "mnuZipAddNew_Click", Nothing, EventArgs.Empty)
             Assert.Contains("does not appear to be valid", Said)
             Assert.Equal({"26554"}, GetRegKeys("Software\TELNEREL\WeatherGrabber\Locations"))
         End Using

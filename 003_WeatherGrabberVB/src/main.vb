@@ -49,7 +49,7 @@ Public Class main
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
-    Private Sub notifyIcon1_MouseMove(ByVal sender As System.Object, ByVal ex As MouseEventArgs) Handles NotifyIcon1.MouseMove
+    Private Sub notifyIcon1_MouseMove(ByVal sender As System.Object, ByVal e As MouseEventArgs) Handles NotifyIcon1.MouseMove
 
         Dim cntrl As System.Windows.Forms.Control
         ' ** don't renew if weather is updating *--
@@ -232,14 +232,10 @@ Public Class main
 
     Private Sub LabelTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelTimer.Tick
 
-        Dim Sensativity As Integer = 20
+        Dim Sensitivity As Integer = 20
 
-        Dim Fader As Decimal = New Decimal(0.05)
-        Dim Sensativity2 As Integer = 20
-
-
-        If System.Math.Abs(pt.X - (System.Windows.Forms.Cursor.Position.X - Me.Width)) <= Sensativity Then
-            If System.Math.Abs(pt.Y - (System.Windows.Forms.Cursor.Position.Y - Me.Height)) <= Sensativity Then
+        If System.Math.Abs(pt.X - (System.Windows.Forms.Cursor.Position.X - Me.Width)) <= Sensitivity Then
+            If System.Math.Abs(pt.Y - (System.Windows.Forms.Cursor.Position.Y - Me.Height)) <= Sensitivity Then
                 Exit Sub
             End If
         End If
@@ -670,7 +666,7 @@ Public Class main
         End With
         Me.ContextMenu1.MenuItems.Item(LocationListIndex).MenuItems.Add(Item)
 
-        AddHandler Item.Click, AddressOf mnuZipAddNew_Click_1
+        AddHandler Item.Click, AddressOf mnuZipAddNew_Click
 
         Item = New MenuItem()
         With Item
@@ -679,7 +675,7 @@ Public Class main
         End With
         Me.ContextMenu1.MenuItems.Item(LocationListIndex).MenuItems.Add(Item)
 
-        AddHandler Item.Click, AddressOf mnuZipDelete_Click_1
+        AddHandler Item.Click, AddressOf mnuZipDelete_Click
 
         'menu item for placing location list
         Item = New MenuItem()
@@ -689,7 +685,7 @@ Public Class main
         End With
         Me.ContextMenu1.MenuItems.Item(LocationListIndex).MenuItems.Add(Item)
 
-        AddHandler Item.Click, AddressOf mnuZipAddNew_Click_1
+        AddHandler Item.Click, AddressOf mnuZipAddNew_Click
 
         For Each Location As Location In Locations
             Item = New MenuItem()
@@ -712,8 +708,6 @@ Public Class main
         Next
     End Sub
     Private Sub mnuHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim W As New Process
-
         Try
             OpenDocument(Path.Combine(Application.StartupPath, "WeatherGrabber.chm"))
         Catch
@@ -724,7 +718,7 @@ Public Class main
     Private Sub mnuAbout_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim About As New frmAbout
         'update version and display on the screen
-        About.lblVersion.Text = "v" & AppVersionShort.ToString
+        About.lblVersion.Text = "v" & AppVersionShort
 
         If Me.RegisteredTo = Nothing Then
             About.lblRegistered.Text = "Trial Version"
@@ -757,9 +751,6 @@ Public Class main
 
     End Sub
     Private Sub mnuPic_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim ex As Exception
-
-
         Dim PictureLocation As String
         Dim PictureBackground As System.Drawing.Image
         Dim UseCustomPicture As Boolean
@@ -803,7 +794,7 @@ Public Class main
                     GeneralFunctions.PictureResize(Me.PictureFileDialog.FileName(), PictureLocation)
 
                     PictureBackground = System.Drawing.Bitmap.FromFile(PictureLocation)
-                Catch ex
+                Catch ex As Exception
 
                     MessageBox.Show("WeatherGrabber cannot use the photo you specified." & vbCrLf & "Please select another file and try again." & vbCrLf & ex.Message, "Cannot use picture", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
@@ -858,7 +849,7 @@ Public Class main
     Private Sub main_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Leave
     End Sub
 
-    Private Sub mnuZipDelete_Click_1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuZipDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Console.WriteLine(sender.text)
         Dim Item As MenuItem
         For Each Item In Me.ContextMenu1.MenuItems.Item(LocationListIndex).MenuItems
@@ -872,7 +863,7 @@ Public Class main
 
     End Sub
 
-    Private Sub mnuZipAddNew_Click_1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuZipAddNew_Click(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Dim result As DialogResult
         Dim Exists As Boolean
