@@ -54,21 +54,18 @@ Module GeneralFunctions
 
     Public Function PictureResize(ByVal sPath As String, ByVal dPath As String)
 
-        'Create the picturebox and the bitmap
-        Dim objPictureBox As New PictureBox
+        'Create the bitmap
         ' The Bitmap keeps sPath open until it is disposed, right after drawing, so dPath may be
         ' sPath itself.
         Dim objBitmap As New Bitmap(sPath)
         Dim objGraphic As Graphics
 
         'Create the canvas for the new image
-        Dim imgX As Integer = 256
-        Dim imgY As Integer = 182
-        Dim intX As Integer = Val(imgX)
-        Dim intY As Integer = Val(imgY)
+        Dim intX As Integer = 256
+        Dim intY As Integer = 182
         ' The output is always 256 x 182 pixels. The whole source is stretched to fit, and its
         ' aspect ratio is not kept.
-        Dim objBitmap2 As Bitmap = New Bitmap(CType(intX, Integer), CType(intY, Integer))
+        Dim objBitmap2 As Bitmap = New Bitmap(intX, intY)
 
         'Resize
         objGraphic = Graphics.FromImage(objBitmap2)
@@ -635,10 +632,10 @@ Module GeneralFunctions
         ' Each unit is the total difference minus the larger unit's total. From 10:00:00 to
         ' 11:05:07 the hours are 1, the minutes 65 - 60 = 5 ("05"), the seconds 3907 - 3900 = 7
         ' ("07"), giving "1:05:07". The hours are never padded or capped at 24.
-        Dim sMins As String = (DateDiff(DateInterval.Minute, StartTime, EndTime) - CDbl((DateDiff(DateInterval.Hour, StartTime, EndTime) * 60).ToString))
+        Dim sMins As String = (DateDiff(DateInterval.Minute, StartTime, EndTime) - DateDiff(DateInterval.Hour, StartTime, EndTime) * 60)
 
         If sMins.Length < 2 Then sMins = "0" & sMins
-        Dim sSecs As String = (DateDiff(DateInterval.Second, StartTime, EndTime) - CDbl((DateDiff(DateInterval.Minute, StartTime, EndTime) * 60).ToString))
+        Dim sSecs As String = (DateDiff(DateInterval.Second, StartTime, EndTime) - DateDiff(DateInterval.Minute, StartTime, EndTime) * 60)
         If sSecs.Length < 2 Then sSecs = "0" & sSecs
         Return sHours & ":" & sMins & ":" & sSecs
     End Function
@@ -697,12 +694,10 @@ Module GeneralFunctions
         'outputs a string like this : C:\program files\...\adobestuff\adobe.exe
         'just like in Adobe.com, and other places, when you see a cropped pathname
         '[directory on drive 'd1']\[association1]\...[deepest sub]\[file]
-        Dim path As String = sPath
-        Dim parts() As String = path.Split("\"c)
+        Dim parts() As String = sPath.Split("\"c)
         ' The first two segments and the last one are kept. "C:\a\b\c\f.exe" gives
         ' "C:\a\...\f.exe". A path with no backslash throws, because parts(1) does not exist.
-        Dim newPath As String = parts(0) & "\" & parts(1) & "\...\" & parts(parts.Length - 1)
-        Return newPath
+        Return parts(0) & "\" & parts(1) & "\...\" & parts(parts.Length - 1)
     End Function
 
     Public Function GetFiles(ByVal dir As String, Optional ByVal Startswith As String = "") As ArrayList
