@@ -16,8 +16,6 @@ Module Registry_Module
         Dim RegKey As RegistryKey
         Dim RegSubKeys() As String
 
-        RegSubKeys = Registry.CurrentUser.GetValueNames()
-
         RegKey = Registry.CurrentUser.OpenSubKey(tKey, False)
 
         Try
@@ -176,7 +174,7 @@ Module Registry_Module
         ' "Software\A\Color" gives key "Software\A\" and value "Color".
         Dim KeyPathSplit() As String = KeyPath.Split("\"c)
 
-        Dim ValueName As String = KeyPathSplit(KeyPathSplit.Length - 1).ToString
+        Dim ValueName As String = KeyPathSplit(KeyPathSplit.Length - 1)
         Dim KeyName As String = Left(KeyPath, KeyPath.Length - ValueName.Length)
 
         Dim regKey As RegistryKey = _
@@ -184,7 +182,6 @@ Module Registry_Module
 
         Try
 
-            regKey = Registry.CurrentUser
             If KeyName.StartsWith("Software\") Then KeyName = FindAndReplace(KeyName, "Software\", "")
             regKey = regKey.OpenSubKey("Software\" & KeyName, True)
 
@@ -218,7 +215,7 @@ Module Registry_Module
 
         Dim KeyPathSplit() As String = KeyPath.Split("\"c)
 
-        Dim ValueName As String = KeyPathSplit(KeyPathSplit.Length - 1).ToString
+        Dim ValueName As String = KeyPathSplit(KeyPathSplit.Length - 1)
         Dim KeyName As String = Left(KeyPath, KeyPath.Length - ValueName.Length)
 
         ' CreateSubKey builds every missing level. The value is always stored as text through
@@ -240,7 +237,7 @@ Module Registry_Module
 
             Dim KeyPathSplit() As String = KeyPath.Split("\"c)
 
-            Dim ValueName As String = KeyPathSplit(KeyPathSplit.Length - 1).ToString
+            Dim ValueName As String = KeyPathSplit(KeyPathSplit.Length - 1)
             Dim KeyName As String = Left(KeyPath, KeyPath.Length - ValueName.Length)
 
             Dim regkey As RegistryKey
