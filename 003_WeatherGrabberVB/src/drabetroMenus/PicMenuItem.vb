@@ -10,7 +10,7 @@ Namespace drabetroMenus
     '/ MenuItem that can draw an Image in the IconMargin.
     '/ </summary>
     '/ <remarks>
-    '/ To use this MenuItem, add it in the normal way to a MainMenu, ContextMenu, or subMenu, switching to the inherits ItemIcons.PicMenuItem
+    '/ To use this MenuItem, add it in the normal way to a MainMenu, ContextMenu, or subMenu, switching to the inherits drabetroMenus.PicMenuItem
     '/ after using the initial designer to create the Item tree. Then, for each item you wish to add an Image to, a) Set its Ownerdraw property to true, and
     '/ b) Assign an Image to its Image property. That's it!<br/><br/>
     '/ Because this is still a MenuItem in every way, with an Image set, when the Checked property is set to True, there are two possible behaviors.
@@ -233,7 +233,6 @@ Namespace drabetroMenus
         Private Sub DrawHiLite(ByVal e As System.Windows.Forms.DrawItemEventArgs)
 
             Dim aaBrushA As Brush = SystemBrushes.Highlight
-            Dim aaPenA As Pen = SystemPens.ControlDark
 
             If Not CBool(e.State And DrawItemState.Disabled) Then
                 If CBool(e.State And DrawItemState.Selected) Or _
@@ -296,7 +295,6 @@ Namespace drabetroMenus
                 e.Graphics.DrawString(lines(1), Me.m_font, TextBrush, rectText, sf)
             End If
             sf.Dispose()
-            lines = Nothing
         End Sub
 
         Private Function JoinItemText() As String
@@ -305,7 +303,7 @@ Namespace drabetroMenus
 
             ' The shortcut name is the Keys converter's display string, added after a Chr(2)
             ' separator.
-            If CBool(Me.ShowShortcut) And (Me.Shortcut <> 0) Then
+            If Me.ShowShortcut And (Me.Shortcut <> 0) Then
                 Dim k As Keys = Me.Shortcut
                 s &= Chr(2) & TypeDescriptor.GetConverter(GetType(Keys)).ConvertToString(k)
             End If
