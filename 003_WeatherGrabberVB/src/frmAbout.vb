@@ -1,6 +1,3 @@
-''' <summary>
-''' When shown modally, Purchase returns Yes and Begin Trial returns No.
-''' </summary>
 Public Class frmAbout
     Inherits System.Windows.Forms.Form
 
@@ -18,7 +15,6 @@ Public Class frmAbout
     ''' cmdRegister starts hidden, so this runs only once the button is shown.
     ''' </summary>
     Private Sub cmdRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRegister.Click
-        Dim p As New Process
         ' Opens the URL in the default browser, then closes the about box.
         Process.Start("http://www.google.com")
         Me.Close()
@@ -29,7 +25,6 @@ Public Class frmAbout
     End Sub
 
     Private Sub cmdSupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSupport.Click
-        Dim p As New Process
         Process.Start("http://www.google.com")
         Me.Close()
     End Sub

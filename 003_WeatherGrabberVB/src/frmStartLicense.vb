@@ -1,3 +1,6 @@
+''' <summary>
+''' When shown modally, Purchase returns Yes and Begin Trial returns No.
+''' </summary>
 Public Class frmStartLicense
     Inherits System.Windows.Forms.Form
 
