@@ -4,7 +4,7 @@ Imports Xunit
 Imports WeatherGrabber.VB
 
 ''' <summary>
-''' The rules WeatherGrabber's jobs rest on.
+''' The rules and error paths that WeatherGrabber rests on.
 ''' </summary>
 Public Class RuleTests
     Implements IDisposable

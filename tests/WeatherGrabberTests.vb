@@ -3,7 +3,7 @@ Imports Xunit
 Imports WeatherGrabber.VB
 
 ''' <summary>
-''' WeatherGrabber's jobs, begun behind the licence check (StartWeather) with the stand-in hosts.
+''' What WeatherGrabber does, begun behind the licence check (StartWeather) with the stand-in hosts.
 ''' </summary>
 Public Class WeatherGrabberTests
     Implements IDisposable
