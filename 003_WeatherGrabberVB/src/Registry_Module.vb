@@ -31,7 +31,7 @@ Module Registry_Module
     Function CreateRegHive(ByVal tPath As String)
 
         ' Break subkey out of key value
-        Dim Y As String
+        Dim SubKeyName As String
 
         ' All segments but the last form the parent key. "Software\A\B" opens "Software\A" and
         ' creates "B". The parent must already exist.
@@ -43,13 +43,13 @@ Module Registry_Module
             If x <> tempstr.Length - 2 Then tDir &= "\"
         Next
 
-        Y = tempstr(tempstr.Length - 1)
+        SubKeyName = tempstr(tempstr.Length - 1)
 
         ' Test for a value
         Dim regKey As RegistryKey = _
         Registry.CurrentUser.OpenSubKey(tDir, True)
 
-        regKey.CreateSubKey(Y)
+        regKey.CreateSubKey(SubKeyName)
 
     End Function
 

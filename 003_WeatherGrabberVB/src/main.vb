@@ -105,15 +105,15 @@ Public Class main
     End Sub
     Private Function UpdateWeather(ByVal Weather As Weather) As Weather
 
-        Dim L3 As New Location
+        Dim NewLocation As New Location
         ' ** set updating flag so mouse move will not move form **--
         Updating = True
 
         Try
-            L3.UpdateWeather()
+            NewLocation.UpdateWeather()
         Catch ex As Exception
             Me.lblLastUpdated.ForeColor = Color.Red
-            NotifyIcon1.Icon = L3.Weather.DrawIcon("--")
+            NotifyIcon1.Icon = NewLocation.Weather.DrawIcon("--")
             If Not ex.InnerException Is Nothing Then
                 Throw New ArgumentException(ex.InnerException.Message)
             End If
@@ -125,12 +125,12 @@ Public Class main
 
 
         ' ** update successful record the time
-        L3.Weather.LastUpdated = DateTime.Now.ToString
+        NewLocation.Weather.LastUpdated = DateTime.Now.ToString
 
         ' ** allow mouse move events to move form
         Updating = False
 
-        Return L3.Weather
+        Return NewLocation.Weather
 
     End Function
 
